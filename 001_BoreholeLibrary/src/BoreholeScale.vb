@@ -1,0 +1,166 @@
+Imports Borehole.Data
+
+Public Class BoreholeScale
+
+#Region "Variables"
+    Private _image_rect As Rectangle
+
+    Private _page_ppu As Single
+
+    Private _graph_ppu As Single
+    Private _height As Single
+    Private _width As Single
+
+    Private _drawing_pen As Pen
+    Private _big_line_size As Integer
+    Private _mid_line_size As Integer
+    Private _small_line_size As Integer
+    Private _offset As Integer
+    Private _line_interval As Integer
+    Private _big_line_interval As Integer
+    Private _down_line_length As Integer
+
+    Private _bitmap As Bitmap
+
+    Private _start As Single
+    Private _end As Single
+
+    Private _rectangles As Rectangle()
+    Private _graph_rectangles As Rectangle()
+    Private _borehole_data As Borehole_Data
+    Private _adjustment As Single
+    Private _control_scale As Single
+    Private _ruler_start As Single
+    Private _ruler_interval As Single
+    Private _font As Font
+
+#End Region
+
+#Region "Properties"
+    Public ReadOnly Property Rectangles()
+        Get
+            Return _rectangles
+        End Get
+    End Property
+
+    Public Property Ruler_Start() As Single
+        Get
+            Return _ruler_start
+        End Get
+        Set(ByVal value As Single)
+            _ruler_start = value
+        End Set
+    End Property
+
+    Public ReadOnly Property Ruler_Interval() As Single
+        Get
+            Return _ruler_interval
+        End Get
+    End Property
+#End Region
+
+#Region "Methods"
+    ''' <summary>
+    ''' Each call redraws the bitmap and moves Ruler_Start forward, so the next call continues
+    ''' the numbering.
+    ''' </summary>
+    Public Function Generate() As Bitmap
+        Generate_Image()
+        Return _bitmap
+    End Function
+
+    Private Sub Generate_Image()
+        Dim graphx As Graphics = Graphics.FromImage(_bitmap)
+        ' Clears the whole bitmap first so the previous ruler does not show through.
+        graphx.FillRectangle(Brushes.White, _bitmap.GetBounds(GraphicsUnit.Pixel))
+        graphx.DrawLine(_drawing_pen, _offset, _start, _offset, _end)
+        Dim dFullLengthPx As Single
+        Dim ruler_current As Single = 0
+        ruler_current = _ruler_start
+        ' Number of whole units along the ruler, for example 500 px at 10 px per unit gives 50
+        ' units and ticks 0 to 50.
+        dFullLengthPx = _down_line_length / _page_ppu
+
+        ' The loop bound is rounded to an Integer. If the unit count is not whole, no pass
+        ' equals dFullLengthPx, so the last tick is drawn as an ordinary one.
+        For Iteration As Integer = 0 To dFullLengthPx
+            If Iteration = 0 Then
+                ' The first tick is always big and labelled with Ruler_Start.
+                graphx.DrawLine(_drawing_pen, _offset, _start, _offset + _big_line_size, _start) ' draw big at top
+                graphx.DrawString((_ruler_start + Iteration).ToString, _font, Brushes.Black, _offset + _big_line_size + 5, _start - 5)
+                ruler_current = _ruler_start + Iteration
+            ElseIf Iteration = dFullLengthPx Then
+                graphx.DrawLine(_drawing_pen, _offset, Iteration * _page_ppu + _start, _offset + _big_line_size, Iteration * _page_ppu + _start) ' draw big at end
+            Else
+                ' _line_interval and _big_line_interval must not be 0, or Mod throws. Every
+                ' _line_interval units gets a mid tick and a label, and ruler_current
+                ' remembers the last label.
+                If Iteration Mod _line_interval = 0 Then
+                    graphx.DrawLine(_drawing_pen, _offset, Iteration * _page_ppu + _start, _offset + _mid_line_size, Iteration * _page_ppu + _start)
+                    graphx.DrawString((_ruler_start + Iteration).ToString, _font, Brushes.Black, _offset + _mid_line_size + 5, Iteration * _page_ppu + _start - 5)
+                    ruler_current = _ruler_start + Iteration
+                Else
+                    graphx.DrawLine(_drawing_pen, _offset, Iteration * _page_ppu + _start, _offset + _small_line_size, Iteration * _page_ppu + _start)
+                End If
+                ' This second line is drawn at the same y as the tick above. A small line over
+                ' a mid tick leaves the longer mid tick visible.
+                If Iteration Mod _big_line_interval = 0 Then
+                    graphx.DrawLine(_drawing_pen, _offset, Iteration * _page_ppu + _start, _offset + _big_line_size, Iteration * _page_ppu + _start)
+                Else
+                    graphx.DrawLine(_drawing_pen, _offset, Iteration * _page_ppu + _start, _offset + _small_line_size, Iteration * _page_ppu + _start)
+                End If
+            End If
+        Next
+
+        ' The interval runs to the last label, not the end tick. With start 100, labels every
+        ' 10 and 55 units, the last label is 150, so the interval is 50 and the next start is
+        ' 150.
+        _ruler_interval = ruler_current - _ruler_start
+        _ruler_start = ruler_current
+    End Sub
+
+    Private Sub GenerateData()
+        ' With no data, nothing is calculated.
+        If _borehole_data.IsEmpty Then Exit Sub
+        Dim adjustment As Single
+        Dim uom As Calculations.Unit_Of_Measure
+        ' Only the first record's unit is used. Matching is case sensitive, and any other text
+        ' falls back to millimetres.
+        Select Case _borehole_data.Borehole_Data(0).Collar_Uom
+            Case "mm"
+                uom = New Calculations.Unit_Of_Measure(Calculations.MeasurementUnit.MM)
+            Case "cm"
+                uom = New Calculations.Unit_Of_Measure(Calculations.MeasurementUnit.CM)
+            Case "m"
+                uom = New Calculations.Unit_Of_Measure(Calculations.MeasurementUnit.M)
+            Case "inch"
+                uom = New Calculations.Unit_Of_Measure(Calculations.MeasurementUnit.Inch)
+            Case "feet"
+                uom = New Calculations.Unit_Of_Measure(Calculations.MeasurementUnit.Feet)
+            Case "yard"
+                uom = New Calculations.Unit_Of_Measure(Calculations.MeasurementUnit.Yard)
+            Case Else
+                uom = New Calculations.Unit_Of_Measure(Calculations.MeasurementUnit.MM)
+        End Select
+
+        adjustment = uom.Adjustment
+
+        Calculate_Rectangles(adjustment)
+
+    End Sub
+
+    Private Sub Calculate_Rectangles(ByVal uom_adjustment As Single)
+
+
+    End Sub
+
+#Region "Calculate Data"
+    Private Sub CalcData()
+
+
+    End Sub
+#End Region
+
+#End Region
+
+End Class
