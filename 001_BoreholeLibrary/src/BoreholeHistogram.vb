@@ -45,7 +45,7 @@ Public Class BoreholeHistogram
         _full_width = PictureWidth
         ' Premultiplied ARGB starts fully transparent, so only the row rectangles get a white
         ' background.
-        _bitmap = New Bitmap(PictureWidth, PictureHeight, PixelFormat.Format64bppPArgb)
+        _bitmap = New Bitmap(PictureWidth, PictureHeight, PixelFormat.Format32bppPArgb)
         _borehole_image = Rectangles
     End Sub
     ''' <summary>

@@ -4,7 +4,7 @@ Imports System.Drawing.Text
 Imports Borehole.Data
 ''' <summary>
 ''' Draws one assay grade as a line down the depth rectangles, with the unclamped value printed in
-''' each rectangle. Everything is drawn onto a 64bpp premultiplied ARGB bitmap sized to the picture.
+''' each rectangle. Everything is drawn onto a 32bpp premultiplied ARGB bitmap sized to the picture.
 ''' </summary>
 Public Class BoreholeLineGraph
 #Region "Private Variables"
@@ -61,7 +61,7 @@ Public Class BoreholeLineGraph
         Me._full_height = PictureHeight
         Me._full_width = PictureWidth
 
-        Me._bitmap = New Bitmap(PictureWidth, PictureHeight, Imaging.PixelFormat.Format64bppPArgb)
+        Me._bitmap = New Bitmap(PictureWidth, PictureHeight, Imaging.PixelFormat.Format32bppPArgb)
 
         Me._borehole_image = Rectangles
 

@@ -48,7 +48,7 @@ Public Class BoreholeProfile
         Me._image_left = PictureLeft
 
         Me._borehole_data = borehole_data
-        Me._bitmap = New Bitmap(PictureWidth, PictureHeight, Imaging.PixelFormat.Format64bppPArgb)
+        Me._bitmap = New Bitmap(PictureWidth, PictureHeight, Imaging.PixelFormat.Format32bppPArgb)
 
         Me._borehole_image = Rectangles
     End Sub

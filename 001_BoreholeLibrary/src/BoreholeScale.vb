@@ -128,19 +128,19 @@ Public Class BoreholeScale
         ' falls back to millimetres.
         Select Case _borehole_data.Borehole_Data(0).Collar_Uom
             Case "mm"
-                uom = New Calculations.Unit_Of_Measure(Calculations.MeasurementUnit.MM)
+                uom = New Calculations.Unit_Of_Measure(Calculations.MeasurementUnit.Millimeters)
             Case "cm"
-                uom = New Calculations.Unit_Of_Measure(Calculations.MeasurementUnit.CM)
+                uom = New Calculations.Unit_Of_Measure(Calculations.MeasurementUnit.Centimeters)
             Case "m"
-                uom = New Calculations.Unit_Of_Measure(Calculations.MeasurementUnit.M)
+                uom = New Calculations.Unit_Of_Measure(Calculations.MeasurementUnit.Meters)
             Case "inch"
-                uom = New Calculations.Unit_Of_Measure(Calculations.MeasurementUnit.Inch)
+                uom = New Calculations.Unit_Of_Measure(Calculations.MeasurementUnit.Inches)
             Case "feet"
                 uom = New Calculations.Unit_Of_Measure(Calculations.MeasurementUnit.Feet)
             Case "yard"
-                uom = New Calculations.Unit_Of_Measure(Calculations.MeasurementUnit.Yard)
+                uom = New Calculations.Unit_Of_Measure(Calculations.MeasurementUnit.Yards)
             Case Else
-                uom = New Calculations.Unit_Of_Measure(Calculations.MeasurementUnit.MM)
+                uom = New Calculations.Unit_Of_Measure(Calculations.MeasurementUnit.Millimeters)
         End Select
 
         adjustment = uom.Adjustment

@@ -33,13 +33,14 @@ Partial Public Class BoreholeTemp
 
 #Region "Constructor"
     ''' <summary>
-    ''' The bitmap is the picture size in 64 bit premultiplied ARGB. Top and left are only
+    ''' The bitmap is the picture size in 32 bit premultiplied ARGB. Top and left are only
     ''' stored here.
     ''' </summary>
-    Public Sub New(ByVal PictureTop As Integer, ByVal PictureLeft As Integer, ByVal PictureWidth As Integer, ByVal PictureHeight As Integer)
+    Public Sub New(ByVal PictureTop As Integer, ByVal PictureLeft As Integer, ByVal PictureWidth As Integer, ByVal PictureHeight As Integer, ByVal borehole_data As Borehole_Data)
+        _bd = borehole_data
         _image_top = PictureTop
         _image_left = PictureLeft
-        _bitmap = New Bitmap(PictureWidth, PictureHeight, Imaging.PixelFormat.Format64bppPArgb)
+        _bitmap = New Bitmap(PictureWidth, PictureHeight, Imaging.PixelFormat.Format32bppPArgb)
     End Sub
 
 #End Region
