@@ -232,7 +232,6 @@ namespace Sedimentological.Container
             _paper = "A3";
 
             panel_paper.Location = new Point(5, toolStrip1.Bottom + 5);
-            _page_items = 15;
 
             CheckForIllegalCrossThreadCalls = false;
         }
@@ -407,7 +406,7 @@ namespace Sedimentological.Container
 
             for (int i = 0; i < _pages; i++)
             {
-                _current_page = i;
+                _current_page = i + 1;
 
                 _image = Get_Image(i);
 

@@ -20,32 +20,28 @@ namespace Sedimentological.Report {
 
         public Panel_Data(int index, Borehole_Data data, bool draw_lithology, int width, int height) {
 
+            // Initializes UI
+            InitializeComponent();
+
             this.Width = width;
             _width = width;
 
             this.Height = height;
             _height = height;
 
-            // Initializes UI
-            InitializeComponent();
-
             Panel_Data_Resize();
 
             if (draw_lithology) {
                 if (data.Lithology_Images.Check_Lithology_Image(data.Merged_Data[index].Merged_Lithology))
                     picture_lithology.Image = data.Lithology_Images.Get_Lithology_Image(data.Merged_Data[index].Merged_Lithology);
-                else if (data.Lithology_Images.Check_Lithology_Color(data.Merged_Data[index].Merged_Lithology)) {
-                    Brush brush = new SolidBrush(data.Lithology_Images.Get_Lithology_Color(data.Merged_Data[index].Merged_Lithology));
-                    picture_lithology.CreateGraphics().FillRectangle(brush, new Rectangle(0, 0, picture_lithology.Width, picture_lithology.Height));
-                }
+                else if (data.Lithology_Images.Check_Lithology_Color(data.Merged_Data[index].Merged_Lithology))
+                    picture_lithology.BackColor = data.Lithology_Images.Get_Lithology_Color(data.Merged_Data[index].Merged_Lithology);
             }
             else {
                 if (data.Stratigraphy_Images.Check_Stratigraphy_Image(data.Merged_Data[index].Merged_Stratigraphy))
                     picture_lithology.Image = data.Stratigraphy_Images.Get_Stratigraphy_Image(data.Merged_Data[index].Merged_Stratigraphy);
-                else if (data.Stratigraphy_Images.Check_Stratigraphy_Color(data.Merged_Data[index].Merged_Stratigraphy)) {
-                    Brush brush = new SolidBrush(data.Stratigraphy_Images.Get_Stratigraphy_Color(data.Merged_Data[index].Merged_Stratigraphy));
-                    picture_lithology.CreateGraphics().FillRectangle(brush, new Rectangle(0, 0, picture_lithology.Width, picture_lithology.Height));
-                }
+                else if (data.Stratigraphy_Images.Check_Stratigraphy_Color(data.Merged_Data[index].Merged_Stratigraphy))
+                    picture_lithology.BackColor = data.Stratigraphy_Images.Get_Stratigraphy_Color(data.Merged_Data[index].Merged_Stratigraphy);
             }
 
             label_depth_to_base_m_data.Text       = ((int)data.Merged_Data[index].Merged_To).ToString();
