@@ -273,7 +273,7 @@ draw:
                             End If
 
 
-                            If Me._borehole_data.Merged_Data.IndexOf(Item) > 0 Then
+                            If Me._borehole_data.Merged_Data.IndexOf(Item) + count > 0 Then
                                 If Me._borehole_data.Merged_Data(Me._borehole_data.Merged_Data.IndexOf(Item) + count - 1).Page = page Then
                                     prev_value_1 = Me._borehole_data.Merged_Data(Me._borehole_data.Merged_Data.IndexOf(Item) + count - 1).Merged_Assay_Copper
                                 Else
@@ -305,7 +305,7 @@ draw:
                             End If
 
 
-                            If Me._borehole_data.Merged_Data.IndexOf(Item) > 0 Then
+                            If Me._borehole_data.Merged_Data.IndexOf(Item) + count > 0 Then
                                 If Me._borehole_data.Merged_Data(Me._borehole_data.Merged_Data.IndexOf(Item) + count - 1).Page = page Then
                                     prev_value_1 = Me._borehole_data.Merged_Data(Me._borehole_data.Merged_Data.IndexOf(Item) + count - 1).Merged_Assay_Silver
                                 Else
@@ -337,7 +337,7 @@ draw:
                             End If
 
 
-                            If Me._borehole_data.Merged_Data.IndexOf(Item) > 0 Then
+                            If Me._borehole_data.Merged_Data.IndexOf(Item) + count > 0 Then
                                 If Me._borehole_data.Merged_Data(Me._borehole_data.Merged_Data.IndexOf(Item) + count - 1).Page = page Then
                                     prev_value_1 = Me._borehole_data.Merged_Data(Me._borehole_data.Merged_Data.IndexOf(Item) + count - 1).Merged_Assay_Gold
                                 Else
@@ -369,7 +369,7 @@ draw:
                             End If
 
 
-                            If Me._borehole_data.Merged_Data.IndexOf(Item) > 0 Then
+                            If Me._borehole_data.Merged_Data.IndexOf(Item) + count > 0 Then
                                 If Me._borehole_data.Merged_Data(Me._borehole_data.Merged_Data.IndexOf(Item) + count - 1).Page = page Then
                                     prev_value_1 = Me._borehole_data.Merged_Data(Me._borehole_data.Merged_Data.IndexOf(Item) + count - 1).Merged_Assay_Uranium
                                 Else
@@ -419,7 +419,7 @@ skip_merged:
 
                 ' Point takes Integers, so each coordinate is rounded to a whole pixel.
                 If count = 0 Then
-                    cur_point = New Point((value_1 * Me._unit) + origin_point.X, (rect.Height / 2))
+                    cur_point = New Point((value_1 * Me._unit) + origin_point.X, (rect.Height / 2) + rect.Top)
                 Else
                     ' prev_point is the middle of the previous rectangle at the previous value.
                     prev_point = New Point((prev_value_1 * Me._unit) + origin_point.X, (Me._borehole_image(count - 1).Height / 2) + Me._borehole_image(count - 1).Top)

@@ -118,8 +118,7 @@ Public Class BoreholeProfile
 
             Me._solid_brush = New SolidBrush(rect_color)
 
-            ' The rectangle is filled once per geology item. The visible fill is the brush left by
-            ' the last item on this page.
+            ' The row takes the geology item count places after the first item on this page.
             If graph_type = "Geology" Then
                 For Each item As Geology_Item In Me._borehole_data.Geology_Data
                     If item.Page = page Then
@@ -150,22 +149,22 @@ Public Class BoreholeProfile
                     End If
                     _graphx.FillRectangle(Me._solid_brush, rect)
                     _graphx.DrawRectangle(border_pen, rect)
-
+                    If item.Page = page Then Exit For
                 Next
 
             ElseIf graph_type = "Merged" Then
                 For Each item As Merged_Item In Me._borehole_data.Merged_Data
-                    ' A blank match makes border_pen transparent for every later rectangle until
-                    ' it is reset after the loop.
+                    ' A blank match draws no border; a non-blank match draws it black again.
                     If item.Blank = True And item.Page = page And item.Rect = rect Then
                         border_pen = New Pen(Color.Transparent, 1)
                         Me._solid_brush = Brushes.White
 
                     ElseIf item.Blank = False And item.Page = page And item.Rect = rect Then
+                        border_pen = New Pen(Color.Black, 1)
                         ' Past the end of the list, the brush already set is kept.
-                        If Me._borehole_data.Merged_Data.IndexOf(item) + count <= Me._borehole_data.Merged_Data.Count - 1 Then
+                        If Me._borehole_data.Merged_Data.IndexOf(item) <= Me._borehole_data.Merged_Data.Count - 1 Then
                             If image_type = "lithology" Then
-                                Dim lithology As String = Me._borehole_data.Merged_Data(Me._borehole_data.Merged_Data.IndexOf(item) + count).Merged_Lithology
+                                Dim lithology As String = Me._borehole_data.Merged_Data(Me._borehole_data.Merged_Data.IndexOf(item)).Merged_Lithology
                                 If Me._borehole_data.Lithology_Images.Check_Lithology_Image(lithology) = True Then
                                     If Me._borehole_data.Lithology_Images.Check_Lithology_Color(lithology) = True Then
                                         Me._solid_brush = New TextureBrush(Me._borehole_data.Lithology_Images.Get_Lithology_Image(lithology))
@@ -183,7 +182,7 @@ Public Class BoreholeProfile
                                 End If
 
                             ElseIf image_type = "stratigraphy" Then
-                                Dim stratigraphy As String = Me._borehole_data.Merged_Data(Me._borehole_data.Merged_Data.IndexOf(item) + count).Merged_Stratigraphy
+                                Dim stratigraphy As String = Me._borehole_data.Merged_Data(Me._borehole_data.Merged_Data.IndexOf(item)).Merged_Stratigraphy
                                 If Me._borehole_data.Stratigraphy_Images.Check_Stratigraphy_Image(stratigraphy) = True Then
                                     If Me._borehole_data.Stratigraphy_Images.Check_Stratigraphy_Color(stratigraphy) = True Then
                                         Me._solid_brush = New TextureBrush(Me._borehole_data.Stratigraphy_Images.Get_Stratigraphy_Image(stratigraphy))

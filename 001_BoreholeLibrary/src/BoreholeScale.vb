@@ -61,6 +61,31 @@ Public Class BoreholeScale
 
 #Region "Methods"
     ''' <summary>
+    ''' control_scale is the drawing scale as a fraction, 0.01 for 1/100. The ruler runs from 50 px
+    ''' down to 10 px above the bottom, the axis line 5 px from the left.
+    ''' </summary>
+    Public Sub New(ByVal PictureTop As Integer, ByVal PictureLeft As Integer, ByVal PictureWidth As Integer, ByVal PictureHeight As Integer, ByVal borehole_data As Borehole_Data, ByVal control_scale As Single)
+        _image_rect = New Rectangle(PictureLeft, PictureTop, PictureWidth, PictureHeight)
+        _width = PictureWidth
+        _height = PictureHeight
+        _borehole_data = borehole_data
+        _control_scale = control_scale
+        _bitmap = New Bitmap(PictureWidth, PictureHeight)
+        _drawing_pen = New Pen(Color.Black, 1)
+        _font = New Font("Microsoft Sans Serif", 8, FontStyle.Regular, GraphicsUnit.Pixel)
+        _offset = 5
+        _start = 50
+        _end = _height - 10
+        _down_line_length = _end - _start
+        _big_line_size = 15
+        _mid_line_size = 10
+        _small_line_size = 5
+        _line_interval = 5
+        _big_line_interval = 10
+        GenerateData()
+    End Sub
+
+    ''' <summary>
     ''' Each call redraws the bitmap and moves Ruler_Start forward, so the next call continues
     ''' the numbering.
     ''' </summary>
@@ -149,9 +174,16 @@ Public Class BoreholeScale
 
     End Sub
 
+    ''' <summary>
+    ''' Pixels per unit of the collar's unit on the page, then one rectangle per merged interval at
+    ''' that spacing, so a ruler tick at a depth and the top of an interval starting there meet.
+    ''' </summary>
     Private Sub Calculate_Rectangles(ByVal uom_adjustment As Single)
-
-
+        _page_ppu = uom_adjustment * Calculations.Unit_Of_Measure.Pixels_Per_mm * _control_scale
+        For Each item As Merged_Item In _borehole_data.Merged_Data
+            item.Rect = New Rectangle(50, CInt(_start + item.Merged_From * _page_ppu), CInt(_width - 55), CInt((item.Merged_To - item.Merged_From) * _page_ppu))
+        Next
+        _rectangles = _borehole_data.Merged_Data.Select(Function(item) item.Rect).ToArray()
     End Sub
 
 #Region "Calculate Data"

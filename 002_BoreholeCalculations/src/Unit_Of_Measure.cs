@@ -57,6 +57,7 @@ namespace Borehole.Calculations
             this._scale = Scale_Value;
             this.CalcUOM();
             this.CalcPPU();
+            this.AdjustPPUForScale();
 
         }
 
