@@ -316,6 +316,9 @@ namespace Sedimentological.Container
         {
             switch (toolstrip_combo_paper_size.SelectedItem.ToString())
             {
+                case "A5":
+                    _page_items = 5;
+                    break;
                 case "A4":
                     _page_items = 15;
                     break;
@@ -388,13 +391,6 @@ namespace Sedimentological.Container
 
         public void _print_document_PrintPage(System.Object sender, System.Drawing.Printing.PrintPageEventArgs e)
         {
-            e.PageSettings.Landscape = true;
-
-            e.PageSettings.PaperSize = new System.Drawing.Printing.PaperSize(
-                _reports[0].Paper, 
-                _paper_sizes.Get_Size(_reports[0].Paper).Width, 
-                _paper_sizes.Get_Size(_reports[0].Paper).Height);
-
             e.Graphics.DrawImage(_image, 10, 10);          
             e.HasMorePages = false;
         }
@@ -403,6 +399,13 @@ namespace Sedimentological.Container
         {
             PrintDocument print_document = new PrintDocument();
             print_document.PrintPage += new PrintPageEventHandler(_print_document_PrintPage);
+
+            print_document.DefaultPageSettings.Landscape = true;
+
+            print_document.DefaultPageSettings.PaperSize = new System.Drawing.Printing.PaperSize(
+                _paper, 
+                _paper_sizes.Get_Size(_paper).Width, 
+                _paper_sizes.Get_Size(_paper).Height);
 
             for (int i = 0; i < _pages; i++)
             {

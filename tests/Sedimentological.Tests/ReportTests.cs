@@ -91,11 +91,16 @@ namespace Sedimentological.Tests
 
                 paper.SelectedIndex = 1;
                 Assert.Equal(3, pages.Items.Count);
+
+                paper.SelectedIndex = 0;
+                Assert.Equal(7, pages.Items.Count);
+                pages.SelectedIndex = 1;
+                Assert.Equal(((int)_bh001.Merged_Data[5].Merged_To).ToString(), First_Row_Depth(form._reports[0]));
             }
         }
 
         [Fact]
-        public void Container_Prints_Every_Page()
+        public void Container_Prints_Every_Page_On_The_Chosen_Paper()
         {
             string folder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF");
             int before = Directory.Exists(folder) ? Directory.GetFiles(folder, "*.pdf").Length : 0;
@@ -110,6 +115,11 @@ namespace Sedimentological.Tests
             for (int i = 0; i < 100 && (!Directory.Exists(folder) || Directory.GetFiles(folder, "*.pdf").Length == before); i++)
                 Thread.Sleep(200);
             Assert.Equal(before + 1, Directory.GetFiles(folder, "*.pdf").Length);
+            string pdf = Directory.GetFiles(folder, "*.pdf").OrderBy(File.GetLastWriteTimeUtc).Last();
+            for (int i = 0; i < 50 && !File.ReadAllText(pdf).Contains("%%EOF"); i++)
+                Thread.Sleep(200);
+            // A3, 1587 x 1123 hundredths of an inch, turned by Landscape.
+            Assert.Contains("/MediaBox [0 0 808 1142]", File.ReadAllText(pdf));
         }
     }
 }
