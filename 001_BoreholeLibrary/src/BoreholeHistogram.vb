@@ -84,7 +84,10 @@ Public Class BoreholeHistogram
             _image_left += 20
             _full_height = _bitmap.Height
             _full_width = _bitmap.Width
-            GenerateImage(Graphics.FromImage(_bitmap), page)
+            Using _graphx As Graphics = Graphics.FromImage(_bitmap)
+                GenerateImage(_graphx, page)
+            End Using
+            _generated = True
             Return _bitmap
         Else
             Return _bitmap
@@ -215,11 +218,15 @@ Public Class BoreholeHistogram
                 _solid_brush = New SolidBrush(_brush_color)
                 Dim rec As New Rectangle(rect.X, rect.Y, CInt(_unit), rect.Height)
                 _graphx.FillRectangle(_solid_brush, rec_mineral)
+                _solid_brush.Dispose()
                 _graphx.DrawRectangle(_black_thin_pen, rec_mineral)
                 Dim data_value_string As New RectangleF(rect.X, rect.Y, rect.Width, rect.Height)
                 ' The grade label is drawn over the bar, inset 2 px and just above the row's
                 ' middle.
-                _graphx.DrawString(_mineral_value.ToString(), New Font("Microsoft Sans Serif", 8, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, New RectangleF(rect.Left + 2, CSng(rect.Top + (rect.Height / 2) - 2), rect.Width, rect.Height))
+                Using label_font As New Font("Microsoft Sans Serif", 8, FontStyle.Regular, GraphicsUnit.Point)
+                    _graphx.DrawString(_mineral_value.ToString(), label_font, Brushes.Black, New RectangleF(rect.Left + 2, CSng(rect.Top + (rect.Height / 2) - 2), rect.Width, rect.Height))
+                End Using
+                item_font.Dispose()
             End If
 
             ' The counter advances for blank rows too, so each rectangle stays paired with its own

@@ -116,7 +116,10 @@ Public Class BoreholeLineGraph
             Me._full_height = Me._bitmap.Height
             Me._full_width = Me._bitmap.Width
 
-            Me.GenerateImage(Graphics.FromImage(Me._bitmap), page)
+            Using _graphx As Graphics = Graphics.FromImage(Me._bitmap)
+                Me.GenerateImage(_graphx, page)
+            End Using
+            Me._generated = True
 
             Return Me._bitmap
         Else
@@ -475,6 +478,8 @@ skip_merged:
                 Dim measured_string As RectangleF = New RectangleF(rect.Left + 2, rect.Top + rect.Height / 2 - 2, rect.Width, rect.Height)
 
                 _graphx.DrawString(string_val, stringFont, Brushes.Black, measured_string)
+                stringFont.Dispose()
+                col.Dispose()
 
                 Dim r_tab_grid As New RectangleF(rect.X, rect.Y, rect.Width, rect.Height)
 

@@ -68,7 +68,10 @@ Public Class BoreholeProfile
             Me._full_width = Me._bitmap.Width
 
             Me.GenerateData()
-            Me.GenerateImage(Graphics.FromImage(Me._bitmap), graph_type, page, image_type)
+            Using _graphx As Graphics = Graphics.FromImage(Me._bitmap)
+                Me.GenerateImage(_graphx, graph_type, page, image_type)
+            End Using
+            Me._generated = True
 
             Return Me._bitmap
         Else
@@ -99,7 +102,7 @@ Public Class BoreholeProfile
         ' This guard also protects the count - 1 indexing after the loop.
         If Me._borehole_image.Length = 0 Then Exit Sub
 
-        Dim border_pen As Pen = New Drawing.Pen(Color.Black, 1)
+        Dim border_pen As Pen = Me._black_thin_pen
 
 
         image_width = 0
@@ -156,11 +159,11 @@ Public Class BoreholeProfile
                 For Each item As Merged_Item In Me._borehole_data.Merged_Data
                     ' A blank match draws no border; a non-blank match draws it black again.
                     If item.Blank = True And item.Page = page And item.Rect = rect Then
-                        border_pen = New Pen(Color.Transparent, 1)
+                        border_pen = Pens.Transparent
                         Me._solid_brush = Brushes.White
 
                     ElseIf item.Blank = False And item.Page = page And item.Rect = rect Then
-                        border_pen = New Pen(Color.Black, 1)
+                        border_pen = Me._black_thin_pen
                         ' Past the end of the list, the brush already set is kept.
                         If Me._borehole_data.Merged_Data.IndexOf(item) <= Me._borehole_data.Merged_Data.Count - 1 Then
                             If image_type = "lithology" Then
@@ -215,11 +218,12 @@ Public Class BoreholeProfile
                 _graphx.DrawRectangle(border_pen, rect)
             End If
 
+            label_font.Dispose()
             count += 1
         Next
         ' The outer frame is always drawn in black, even after a blank interval made the border
         ' transparent.
-        border_pen = New Pen(Color.Black, 1)
+        border_pen = Me._black_thin_pen
 
         ' After the loop count equals the number of rectangles, so count - 1 is the last one.
         image_width = Me._borehole_image(count - 1).Right

@@ -142,6 +142,7 @@ Public Class BoreholeScale
         ' 150.
         _ruler_interval = ruler_current - _ruler_start
         _ruler_start = ruler_current
+        graphx.Dispose()
     End Sub
 
     Private Sub GenerateData()

@@ -63,7 +63,10 @@ Partial Public Class BoreholeTemp
             GenerateData()
 
             ' Draws over the existing bitmap without clearing it.
-            GenerateImage(Graphics.FromImage(_bitmap))
+            Using _graphx As Graphics = Graphics.FromImage(_bitmap)
+                GenerateImage(_graphx)
+            End Using
+            _generated = True
             Return _bitmap
         Else
             Return _bitmap
@@ -95,13 +98,17 @@ Partial Public Class BoreholeTemp
             ' Each channel is 1 to 254, since Next excludes its upper bound.
             _solid_brush = New SolidBrush(fill_color)
             _graphx.FillRectangle(_solid_brush, rect)
+            _solid_brush.Dispose()
             _graphx.DrawRectangle(_black_thin_pen, rect)
 
             Dim r As New RectangleF(rect.X, rect.Y, rect.Width, rect.Height)
             ' Geology_Data is read in step with the rectangles, so it needs at least as many
             ' entries. The text box is shifted 5 px, so text can run 5 px past the right and
             ' bottom edges.
-            _graphx.DrawString("Lithology: " & _bd.Geology_Data(index).Geology_Lithology, New Font("Microsoft Sans Serif", 8, FontStyle.Regular, GraphicsUnit.Pixel), Brushes.Black, New RectangleF(rect.X + 5, rect.Y + 5, rect.Width, rect.Height))
+            Using label_font As New Font("Microsoft Sans Serif", 8, FontStyle.Regular, GraphicsUnit.Pixel)
+                _graphx.DrawString("Lithology: " & _bd.Geology_Data(index).Geology_Lithology, label_font, Brushes.Black, New RectangleF(rect.X + 5, rect.Y + 5, rect.Width, rect.Height))
+            End Using
+            f.Dispose()
             index += 1
         Next
     End Sub
