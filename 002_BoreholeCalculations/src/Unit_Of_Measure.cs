@@ -161,7 +161,7 @@ namespace Borehole.Calculations
 
             if (uom > this._unit)
             {
-                this._adjustment_from_mm *= _adjustment;
+                this._adjustment_from_mm = (_adjustment / this._adjustment_from_mm);
             }
             else if (uom < this._unit)
             {

@@ -13,6 +13,9 @@ namespace Sedimentological.Tests
             Assert.Equal(1152, new Unit_Of_Measure(MeasurementUnit.Feet).PixelsPerUnit, 3);
             Assert.Equal(11.52, new Unit_Of_Measure(MeasurementUnit.Feet, 0.01f).PixelsPerUnit, 3);
             Assert.Equal(0.96, new Unit_Of_Measure(MeasurementUnit.Inches, new ScaleValue(2)).PixelsPerUnit, 3);
+            // Centimetres on a page in metres and the other way round: reciprocal factors.
+            Assert.Equal(100, new Unit_Of_Measure(MeasurementUnit.Centimeters, MeasurementUnit.Meters, 1f).Adjustment, 6);
+            Assert.Equal(0.01, new Unit_Of_Measure(MeasurementUnit.Meters, MeasurementUnit.Centimeters, 1f).Adjustment, 6);
         }
 
         [Fact]
