@@ -372,7 +372,9 @@ namespace Sedimentological.Container
 
             if (panel_paper.Controls.Count > 0)
             {
+                Control previous = panel_paper.Controls[0];
                 panel_paper.Controls.RemoveAt(0);
+                previous.Dispose();
             }
 
             panel_paper.Controls.Add(_reports[0]);
@@ -384,9 +386,13 @@ namespace Sedimentological.Container
 
         private void toolstrip_button_print_Click(object sender, EventArgs e)
         {
+            int viewed_index = toolstrip_combo_pages.SelectedIndex;
             panel_paper.Controls.Clear();
             Print();
             toolstrip_combo_pages.SelectedIndex = _current_page - 1;
+            // Print leaves its last page on show: the page viewed before it is chosen again.
+            if (viewed_index >= 0)
+                toolstrip_combo_pages.SelectedIndex = viewed_index;
         }
 
         public void _print_document_PrintPage(System.Object sender, System.Drawing.Printing.PrintPageEventArgs e)
@@ -411,6 +417,7 @@ namespace Sedimentological.Container
             {
                 _current_page = i + 1;
 
+                if (_image != null) _image.Dispose();
                 _image = Get_Image(i);
 
                 print_document.Print();
@@ -432,7 +439,7 @@ namespace Sedimentological.Container
             if (panel_paper.InvokeRequired)
             {
                 SetControlCallback control_callback = new SetControlCallback(Add_Control);
-                BeginInvoke(control_callback, (Object)_reports[0]);
+                BeginInvoke(control_callback);
             }
             else
             {

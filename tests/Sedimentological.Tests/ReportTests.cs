@@ -75,6 +75,7 @@ namespace Sedimentological.Tests
                 ToolStripComboBox borehole = Field<ToolStripComboBox>(form, "toolstrip_combo_borehole");
                 ToolStripComboBox pages = Field<ToolStripComboBox>(form, "toolstrip_combo_pages");
                 Assert.Equal("A3", paper.SelectedItem);
+                Assert.Equal(25, form._page_items);
                 Assert.Equal(new Size(1587, 1123), Report_Container_Form.panel_paper.Size);
 
                 // Before any borehole is chosen.
@@ -107,14 +108,16 @@ namespace Sedimentological.Tests
             using (Report_Container_Form form = new Report_Container_Form())
             {
                 form.Show();
-                Field<ToolStripComboBox>(form, "toolstrip_combo_borehole").SelectedIndex = 1;
+                Field<ToolStripComboBox>(form, "toolstrip_combo_borehole").SelectedIndex = 0;
                 Field<ToolStripComboBox>(form, "toolstrip_combo_pages").SelectedIndex = 0;
                 Field<ToolStripButton>(form, "toolstrip_button_print").PerformClick();
+                // Back on the page viewed before printing, not the last one printed.
                 Assert.Equal(0, Field<ToolStripComboBox>(form, "toolstrip_combo_pages").SelectedIndex);
+                Assert.Equal("Page 1 of 2", Report_Container_Form.panel_paper.Controls[0].Controls.OfType<Label>().Single().Text);
             }
-            for (int i = 0; i < 100 && (!Directory.Exists(folder) || Directory.GetFiles(folder, "*.pdf").Length == before); i++)
+            for (int i = 0; i < 100 && (!Directory.Exists(folder) || Directory.GetFiles(folder, "*.pdf").Length < before + 2); i++)
                 Thread.Sleep(200);
-            Assert.Equal(before + 1, Directory.GetFiles(folder, "*.pdf").Length);
+            Assert.Equal(before + 2, Directory.GetFiles(folder, "*.pdf").Length);
             string pdf = Directory.GetFiles(folder, "*.pdf").OrderBy(File.GetLastWriteTimeUtc).Last();
             for (int i = 0; i < 50 && !File.ReadAllText(pdf).Contains("%%EOF"); i++)
                 Thread.Sleep(200);
