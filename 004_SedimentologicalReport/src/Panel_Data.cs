@@ -45,7 +45,7 @@ namespace Sedimentological.Report {
             }
 
             label_depth_to_base_m_data.Text       = ((int)data.Merged_Data[index].Merged_To).ToString();
-            label_depth_to_bace_cm_data.Text      = (decimal.Remainder((decimal)data.Merged_Data[index].Merged_To, 1)).ToString();
+            label_depth_to_bace_cm_data.Text      = ((int)(decimal.Remainder((decimal)data.Merged_Data[index].Merged_To, 1) * 100)).ToString();
             label_strat_designation_data.Text     = data.Merged_Data[index].Merged_Stratigraphy;
             label_lithology_data.Text             = data.Merged_Data[index].Merged_Lithology;
             label_cba_to_core_axis_data.Text      = data.Merged_Data[index].Merged_Geology_Core_Bearing_Angle.ToString();
@@ -74,7 +74,7 @@ namespace Sedimentological.Report {
                     
                 } else if (item.Name == "label_strat_type_data") {
                     item.Width = (int)_strat_type_width;
-                } else if (item.Name != "label_remarks_data") {
+                } else if (item.Name == "label_remarks_data") {
                     item.Width = (int)_remarks_width;
                 }
             }

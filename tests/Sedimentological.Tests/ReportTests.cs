@@ -63,6 +63,13 @@ namespace Sedimentological.Tests
 
             Panel_Data shale = new Panel_Data(2, _bh001, true, 1000, 20);
             Assert.Equal(Color.FromArgb(0x70, 0x80, 0x90).ToArgb(), Field<PictureBox>(shale, "picture_lithology").BackColor.ToArgb());
+
+            // A base at 12.34 m: 12 m and 34 cm.
+            Borehole_Data bh002 = new Borehole_Data("BH-002");
+            bh002.Merged_Data[0].Merged_To = 12.34f;
+            Panel_Data fraction = new Panel_Data(0, bh002, true, 1000, 20);
+            Assert.Equal("12", Field<Label>(fraction, "label_depth_to_base_m_data").Text);
+            Assert.Equal("34", Field<Label>(fraction, "label_depth_to_bace_cm_data").Text);
         }
 
         [Fact]
