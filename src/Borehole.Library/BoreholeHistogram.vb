@@ -214,19 +214,15 @@ Public Class BoreholeHistogram
                 ' Each drawn row gets a rule along its bottom edge, running to 5 px short of the
                 ' right side.
                 _graphx.DrawLine(_black_thin_pen, rect.Left - 45, rect.Bottom, _full_width - 5, rect.Bottom)
-                Dim item_font As New Font("Arial", 12)
                 _solid_brush = New SolidBrush(_brush_color)
-                Dim rec As New Rectangle(rect.X, rect.Y, CInt(_unit), rect.Height)
                 _graphx.FillRectangle(_solid_brush, rec_mineral)
                 _solid_brush.Dispose()
                 _graphx.DrawRectangle(_black_thin_pen, rec_mineral)
-                Dim data_value_string As New RectangleF(rect.X, rect.Y, rect.Width, rect.Height)
                 ' The grade label is drawn over the bar, inset 2 px and just above the row's
                 ' middle.
                 Using label_font As New Font("Microsoft Sans Serif", 8, FontStyle.Regular, GraphicsUnit.Point)
                     _graphx.DrawString(_mineral_value.ToString(), label_font, Brushes.Black, New RectangleF(rect.Left + 2, CSng(rect.Top + (rect.Height / 2) - 2), rect.Width, rect.Height))
                 End Using
-                item_font.Dispose()
             End If
 
             ' The counter advances for blank rows too, so each rectangle stays paired with its own

@@ -76,8 +76,8 @@ Public Class BoreholeLineGraph
         Me._mineral = Me._mineral.Replace("Assay_", "")
         Me._mineral = Me._mineral.Replace("Merged_", "")
 
-        Dim k As New Mineral_Color_List
-        Me._brush_color = k.Get_Color(Me._mineral, value)
+        Dim color_list As New Mineral_Color_List
+        Me._brush_color = color_list.Get_Color(Me._mineral, value)
 
         ' A fixed colour per mineral is used only when the lookup returns Color.Empty. Other
         ' mineral names keep Color.Empty.
@@ -410,8 +410,6 @@ skip_merged:
             ' rectangles and items stay aligned.
             If last_blank = False Then
 
-                Dim r_boh_image As New Rectangle(rect.X, rect.Y, value_1 * Me._unit, rect.Height)
-
                 ' The separator runs from 45 px left of the rectangle to 5 px short of the right
                 ' edge.
                 _graphx.DrawLine(Me._black_thin_pen, rect.Left - 45, rect.Bottom, Me._full_width - 5, rect.Bottom)
@@ -480,8 +478,6 @@ skip_merged:
                 _graphx.DrawString(string_val, stringFont, Brushes.Black, measured_string)
                 stringFont.Dispose()
                 col.Dispose()
-
-                Dim r_tab_grid As New RectangleF(rect.X, rect.Y, rect.Width, rect.Height)
 
             End If
             ' count is both the rectangle index and the offset into the item list, so it must

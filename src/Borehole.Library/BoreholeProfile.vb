@@ -117,8 +117,6 @@ Public Class BoreholeProfile
             ' rectangle.
             rect_color = Color.FromArgb(r_rand.Next(1, 255), r_rand.Next(1, 255), r_rand.Next(1, 255))
 
-            Dim label_font As New Font("Arial", 12)
-
             Me._solid_brush = New SolidBrush(rect_color)
 
             ' The row takes the geology item count places after the first item on this page.
@@ -218,7 +216,6 @@ Public Class BoreholeProfile
                 _graphx.DrawRectangle(border_pen, rect)
             End If
 
-            label_font.Dispose()
             count += 1
         Next
         ' The outer frame is always drawn in black, even after a blank interval made the border

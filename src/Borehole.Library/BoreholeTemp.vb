@@ -94,21 +94,18 @@ Partial Public Class BoreholeTemp
             _graphx.DrawLine(_black_thin_pen, rect.Left, rect.Bottom, _full_width - 20, rect.Bottom)
             ' random color
             fill_color = Color.FromArgb(rand.Next(1, 255), rand.Next(1, 255), rand.Next(1, 255))
-            Dim f As New Font("Arial", 12)
             ' Each channel is 1 to 254, since Next excludes its upper bound.
             _solid_brush = New SolidBrush(fill_color)
             _graphx.FillRectangle(_solid_brush, rect)
             _solid_brush.Dispose()
             _graphx.DrawRectangle(_black_thin_pen, rect)
 
-            Dim r As New RectangleF(rect.X, rect.Y, rect.Width, rect.Height)
             ' Geology_Data is read in step with the rectangles, so it needs at least as many
             ' entries. The text box is shifted 5 px, so text can run 5 px past the right and
             ' bottom edges.
             Using label_font As New Font("Microsoft Sans Serif", 8, FontStyle.Regular, GraphicsUnit.Pixel)
                 _graphx.DrawString("Lithology: " & _bd.Geology_Data(index).Geology_Lithology, label_font, Brushes.Black, New RectangleF(rect.X + 5, rect.Y + 5, rect.Width, rect.Height))
             End Using
-            f.Dispose()
             index += 1
         Next
     End Sub
