@@ -99,22 +99,21 @@ Public Class BoreholeScale
         ' Clears the whole bitmap first so the previous ruler does not show through.
         graphx.FillRectangle(Brushes.White, _bitmap.GetBounds(GraphicsUnit.Pixel))
         graphx.DrawLine(_drawing_pen, _offset, _start, _offset, _end)
-        Dim dFullLengthPx As Single
-        Dim ruler_current As Single = 0
-        ruler_current = _ruler_start
+        Dim full_length_units As Single
+        Dim ruler_current As Single = _ruler_start
         ' Number of whole units along the ruler, for example 500 px at 10 px per unit gives 50
         ' units and ticks 0 to 50.
-        dFullLengthPx = _down_line_length / _page_ppu
+        full_length_units = _down_line_length / _page_ppu
 
         ' The loop bound is rounded to an Integer. If the unit count is not whole, no pass
-        ' equals dFullLengthPx, so the last tick is drawn as an ordinary one.
-        For Iteration As Integer = 0 To dFullLengthPx
+        ' equals full_length_units, so the last tick is drawn as an ordinary one.
+        For Iteration As Integer = 0 To full_length_units
             If Iteration = 0 Then
                 ' The first tick is always big and labelled with Ruler_Start.
                 graphx.DrawLine(_drawing_pen, _offset, _start, _offset + _big_line_size, _start) ' draw big at top
                 graphx.DrawString((_ruler_start + Iteration).ToString, _font, Brushes.Black, _offset + _big_line_size + 5, _start - 5)
                 ruler_current = _ruler_start + Iteration
-            ElseIf Iteration = dFullLengthPx Then
+            ElseIf Iteration = full_length_units Then
                 graphx.DrawLine(_drawing_pen, _offset, Iteration * _page_ppu + _start, _offset + _big_line_size, Iteration * _page_ppu + _start) ' draw big at end
             Else
                 ' _line_interval and _big_line_interval must not be 0, or Mod throws. Every

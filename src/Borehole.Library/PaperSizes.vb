@@ -57,8 +57,7 @@ Public Class PaperSizes
     Public Function Get_Size(ByVal name As String) As Size
         For Each paper_size As PaperSize In Me
             If paper_size.Paper_String = name Then
-                Dim found_size As New Size(paper_size.Paper_Width, paper_size.Paper_Height)
-                Return found_size
+                Return New Size(paper_size.Paper_Width, paper_size.Paper_Height)
             End If
         Next
     End Function

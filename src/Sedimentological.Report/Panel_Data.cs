@@ -116,8 +116,8 @@ namespace Sedimentological.Report {
             label_amount_data.Left = label_position_data.Right;
             label_unit_grade_data.Left = label_amount_data.Right;            
             label_zone_data.Left = label_unit_grade_data.Right;
-            label_remarks_data.Width = (int)(this.Width) - label_zone_data.Right;
-            label_remarks_data.Left = (int)(this.Width) - label_remarks_data.Width;
+            label_remarks_data.Width = this.Width - label_zone_data.Right;
+            label_remarks_data.Left = this.Width - label_remarks_data.Width;
         }
     }
 }
